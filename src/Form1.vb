@@ -3,10 +3,18 @@ Imports System.Text.RegularExpressions
 Imports ImageMagick
 
 Public Class Form1
+    Private Declare Function dlopen Lib "libdl.so.2" (fileName As String, flags As Integer) As IntPtr
+
     Public Sub New()
         ' This call is required by the designer.
         InitializeComponent()
         ' Add any initialization after the InitializeComponent() call.
+        ' On Unix, open Magick's native library with its own GLib (RTLD_LAZY Or RTLD_DEEPBIND) before Magick.NET loads it beside libgdiplus.
+        If Environment.OSVersion.Platform = PlatformID.Unix Then
+            For Each arch In {"x64", "arm64"}
+                dlopen(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, $"libMagick.Native-Q8-{arch}.dll.so"), 1 Or 8)
+            Next
+        End If
 
     End Sub
 
