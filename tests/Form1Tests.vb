@@ -108,7 +108,6 @@ Public Class Form1Tests
 
     <Fact>
     Public Sub GetDirectoryContents_FiltersExcludesAndRecurses()
-        Dim keep = Path.Combine(root, "keep")
         For Each name In {"a.png", "b.txt", Path.Combine("keep", "c.png"), Path.Combine("keep", "inner", "e.png"), Path.Combine("skip", "d.png")}
             Directory.CreateDirectory(Path.GetDirectoryName(Path.Combine(root, name)))
             File.WriteAllText(Path.Combine(root, name), "")
