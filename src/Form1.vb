@@ -40,7 +40,15 @@ Public Class Form1
             End If
 
             Dim dir As String = f.Trim()
-            Dim results As List(Of String) = GetDirectoryContents(dir, recursive, "\.(jpg|jpeg|png|gif|bmp|tif|tga)$")
+            Dim results As List(Of String)
+            Try
+                results = GetDirectoryContents(dir, recursive, "\.(jpg|jpeg|png|gif|bmp|tif|tga)$")
+            Catch ex As Exception
+                output.Add($"Error processing folder: {dir}")
+                output.Add($"Error: {ex.Message}")
+                output.Add("")
+                Continue For
+            End Try
             Dim sizeRegex As String = "\(\d+x\d+\)\.(jpg|jpeg|png|gif|bmp|tif|tga)$"
 
             For Each fpath In results

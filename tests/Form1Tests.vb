@@ -10,6 +10,9 @@ Public Class Form1Tests
     Private ReadOnly form As New Form1()
     Private ReadOnly root As String = Path.Combine(Path.GetTempPath(), Path.GetRandomFileName())
 
+    Private Declare Function chmod Lib "libc" (path As String, mode As Integer) As Integer
+    Private Declare Function setfsuid Lib "libc" (fsuid As Integer) As Integer
+
     Public Sub New()
         form.Show()
         Directory.CreateDirectory(root)
@@ -82,6 +85,21 @@ Public Class Form1Tests
         form.CheckBoxRecursive.Checked = True
         Rename(root)
         Assert.Equal({Path.Combine("sub", "deep(30x20).png"), "top(30x20).png"}, Names())
+
+        ' A sub folder that the user cannot read is reported, and the folders after it are still renamed.
+        MakeImage(Path.Combine("next", "z.png"), 30, 20)
+        Directory.CreateDirectory(Path.Combine(root, "sub", "locked"))
+        chmod(Path.Combine(root, "sub", "locked"), 0)
+        chmod(Path.Combine(root, "next"), &O777)
+        Dim output As String()
+        setfsuid(65534) ' root reads any folder, so read as nobody; a user other than root keeps its own
+        Try
+            output = Rename(root & vbLf & Path.Combine(root, "next"))
+        Finally
+            setfsuid(0)
+        End Try
+        Assert.Contains("Error processing folder: " & root, output)
+        Assert.Equal({Path.Combine("next", "z(30x20).png"), Path.Combine("sub", "deep(30x20).png"), "top(30x20).png"}, Names())
     End Sub
 
     <Fact>
