@@ -69,7 +69,7 @@ Public Class Form1
                         Dim newWidth, newHeight As Integer
 
                         If RadioButtonRelativeSize.Checked Then
-                            Dim ratio As Double = CDbl(width) / CDbl(height)
+                            Dim ratio As Double = width / height
 
                             If width > height Then
                                 newWidth = defaultSize
