@@ -85,12 +85,12 @@ Public Class Form1
 
                         End If
 
-                        Dim nName As String = Path.GetFileNameWithoutExtension(fpath) & String.Format("({0}x{1})", newWidth, newHeight) & Path.GetExtension(fpath)
-                        Dim nPath As String = Path.Combine(Path.GetDirectoryName(fpath), nName)
-                        File.Move(fpath, nPath)
+                        Dim newName As String = Path.GetFileNameWithoutExtension(fpath) & String.Format("({0}x{1})", newWidth, newHeight) & Path.GetExtension(fpath)
+                        Dim newPath As String = Path.Combine(Path.GetDirectoryName(fpath), newName)
+                        File.Move(fpath, newPath)
 
                         output.Add(fpath)
-                        output.Add("=> " & nPath)
+                        output.Add("=> " & newPath)
                         output.Add("")
 
                     End Using
